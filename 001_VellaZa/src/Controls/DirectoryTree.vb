@@ -21,6 +21,7 @@ Public Class DirectoryTree
 
     Public Sub New()
         MyBase.New()
+        InitializeComponent()
     End Sub
 
     ''' <summary>
@@ -28,6 +29,7 @@ Public Class DirectoryTree
     ''' </summary>
     Public Sub New(ByVal Path As String)
         MyBase.New()
+        InitializeComponent()
         If Path.Length > 0 Then
             _CurrentDirectory = Path
             Me.Path = Path
@@ -234,7 +236,7 @@ Public Class DirectoryTree
         Dim FileArgs As FileArguments
         ' Placeholder and error nodes have no Tag, so they are ignored here.
         If SelectedNode Is Nothing OrElse SelectedNode.Tag Is Nothing Then Exit Sub
-        If File.Exists(System.IO.Path.Combine(SelectedNode.Tag, SelectedNode.Text)) Then
+        If System.IO.File.Exists(System.IO.Path.Combine(SelectedNode.Tag, SelectedNode.Text)) Then
             oFile = New System.IO.FileInfo(System.IO.Path.Combine(SelectedNode.Tag, SelectedNode.Text))
             FileArgs.DirectoryName = SelectedNode.Tag
             FileArgs.FileName = SelectedNode.Text
@@ -263,7 +265,7 @@ Public Class DirectoryTree
         ' Placeholder and error nodes have no Tag.
         If SelectedNode.Tag Is Nothing Then Exit Sub
 
-        If File.Exists(System.IO.Path.Combine(SelectedNode.Tag, SelectedNode.Text)) Then
+        If System.IO.File.Exists(System.IO.Path.Combine(SelectedNode.Tag, SelectedNode.Text)) Then
             oFile = New System.IO.FileInfo(System.IO.Path.Combine(SelectedNode.Tag, SelectedNode.Text))
             FileArgs.DirectoryName = SelectedNode.Tag
             FileArgs.FileName = SelectedNode.Text

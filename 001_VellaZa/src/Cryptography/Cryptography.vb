@@ -69,7 +69,7 @@ End Class
 Public Class Hashing
   Public Shared Function MD5Hash(ByVal Filename As String) As String
     Dim HashValue() As Byte
-    Dim FileStreamUsed As New System.IO.FileStream(Filename, IO.FileMode.Open, IO.FileAccess.Read)
+    Dim FileStreamUsed As New System.IO.FileStream(Filename, System.IO.FileMode.Open, System.IO.FileAccess.Read)
     HashValue = New System.Security.Cryptography.MD5CryptoServiceProvider().ComputeHash(FileStreamUsed)
     FileStreamUsed.Close()
     Dim PrintValue As String = System.BitConverter.ToString(HashValue)
@@ -109,7 +109,7 @@ Public Class Hashing
   End Function
 
   Public Shared Function SHA1Hash(ByVal Filename As String) As String
-    Dim FileStreamUsed As New System.IO.FileStream(Filename, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read, 8192)
+    Dim FileStreamUsed As New System.IO.FileStream(Filename, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read, 8192)
     Dim HashValue As Byte()
     Dim ComputeSHA1 As New System.Security.Cryptography.SHA1CryptoServiceProvider
     ComputeSHA1.ComputeHash(FileStreamUsed)
@@ -141,7 +141,7 @@ Public Class Hashing
       ' The array has 1025 elements; reads only ever fill the first BUFFER_SIZE.
       ReDim TempReadBuffer(BUFFER_SIZE)
 
-      Dim FileStreamUsed As New IO.FileStream(Filename, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read, 8192)
+      Dim FileStreamUsed As New System.IO.FileStream(Filename, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read, 8192)
 
       ByteCount = FileStreamUsed.Read(TempReadBuffer, 0, BUFFER_SIZE)
 

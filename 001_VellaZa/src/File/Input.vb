@@ -4,7 +4,7 @@ Public Class Input
     Dim TmpFile As String = ""
     ' Any failure, including a missing file, returns "", the same as an empty file.
     Try
-      Dim TmpStream As New IO.StreamReader(Filename)
+      Dim TmpStream As New System.IO.StreamReader(Filename)
       TmpFile = TmpStream.ReadToEnd
       TmpStream.Close()
       TmpStream = Nothing

@@ -43,7 +43,7 @@ Public Class INI
         Dim S As New StringBuilder(MAX_ENTRY)
         Dim length As Integer = GetPrivateProfileString(sSection, sKey, iDefault.ToString, S, MAX_ENTRY, sFilename)
         ' Convert.ToDecimal uses the current culture and throws on text that is not a number.
-        Return Convert.ToDecimal(S.ToString)
+        Return System.Convert.ToDecimal(S.ToString)
     End Function
     Public Shared Function ReadLong(ByVal sSection As String, ByVal sKey As String, ByVal lDefault As Long, Optional ByVal sFilename As String = "?") As Long        ' Read Long from INI file
         If sFilename = "?" Then sFilename = _Filename
@@ -55,11 +55,11 @@ Public Class INI
         Try
             ' CType of a Byte to String gives its decimal digits, and the stored text is decoded
             ' as Base64.
-            Return Convert.FromBase64String(INI.ReadString(sSection, sKey, CType(sDefault, String), sFilename))
+            Return System.Convert.FromBase64String(INI.ReadString(sSection, sKey, CType(sDefault, String), sFilename))
         Catch
         End Try
         ' The fallback decodes the default's digits; any exception it throws is not caught.
-        Return Convert.FromBase64String(CType(sDefault, String))
+        Return System.Convert.FromBase64String(CType(sDefault, String))
     End Function
     Public Shared Function ReadBoolean(ByVal sSection As String, ByVal sKey As String, ByVal sDefault As Boolean, Optional ByVal sFilename As String = "?") As Boolean        ' Read Boolean from INI file
         If sFilename = "?" Then sFilename = _Filename

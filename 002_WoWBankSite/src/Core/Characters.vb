@@ -129,7 +129,7 @@ Public Class Characters
 
 			For Each [Char] In WoW_BankSite.Core.Characters.Items
 
-				If ([Char].Name = lvwItem.Text) Then
+				If ([Char].Name = lvwItem.SubItems(1).Text) Then
 					lvwItem.Checked = [Char].Selected
 				End If
 

@@ -133,6 +133,10 @@ Public Class frmMain
 #Region " Specific Methods "
 
     Private Sub lvwCharacters_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles lvwCharacters.ItemCheck
+        ' Only the user's own changes are kept: the row text is the server, sub-item 1 the character.
+        If Not UserFired Then Exit Sub
+        Characters.Add(lvwCharacters.Items(e.Index).Text, lvwCharacters.Items(e.Index).SubItems(1).Text, e.NewValue = CheckState.Checked)
+        Characters.Save()
     End Sub
 
 #End Region
