@@ -1,4 +1,3 @@
-Imports System.IO
 Imports WoW_BankSite.Common
 
 ''' <summary>
@@ -84,5 +83,25 @@ Public Module Fixture
             System.Threading.Thread.Sleep(10)
         Loop
         Return Done()
+    End Function
+
+    ''' <summary>
+    ''' Runs Action, answers each message box it shows with Answer, and returns the boxes' texts.
+    ''' </summary>
+    Public Function AnswerMessageBoxes(ByVal Action As Action, Optional ByVal Answer As DialogResult = DialogResult.OK) As List(Of String)
+        Dim Texts As New List(Of String)
+        Using Timer As New Timer
+            Timer.Interval = 50
+            AddHandler Timer.Tick, Sub()
+                                       For Each Box As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                           If Box.GetType.Name <> "MessageBoxForm" OrElse Box.DialogResult <> DialogResult.None Then Continue For
+                                           Texts.Add(CStr(Box.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Box)))
+                                           Box.DialogResult = Answer
+                                       Next
+                                   End Sub
+            Timer.Start()
+            Action()
+        End Using
+        Return Texts
     End Function
 End Module
