@@ -4,6 +4,6 @@
 set -e
 cd "$(dirname "$0")"
 if [ -z "$DISPLAY" ]; then exec xvfb-run -a -s "-screen 0 1024x768x24" "$0" "$@"; fi
-dotnet build BankSite.slnx
+dotnet build BankSite.slnx -nologo -clp:NoSummary
 packages=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')
 mono "$packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" tests/bin/Debug/net48/Tests.dll -noappdomain -parallel none "$@"
