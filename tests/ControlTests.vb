@@ -1,0 +1,73 @@
+Imports System.Threading
+
+Public Class ControlTests
+    Private Shared Function NewFolder() As String
+        NewFolder = Path.Combine(Path.GetTempPath(), "vellaza-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(NewFolder)
+    End Function
+
+    Private Shared Function Names(ByVal Nodes As TreeNodeCollection) As String()
+        Return Nodes.Cast(Of TreeNode).Select(Function(Node) Path.GetFileName(Node.Text)).ToArray
+    End Function
+
+    <Fact>
+    Public Sub DirectoryTreeListsFoldersBeforeFilesAndFillsChildrenOnExpand()
+        Dim Folder As String = NewFolder()
+        File.WriteAllText(Path.Combine(Folder, "b.txt"), "b")
+        File.WriteAllText(Path.Combine(Folder, "a.txt"), "a")
+        Directory.CreateDirectory(Path.Combine(Folder, "asub"))
+        Directory.CreateDirectory(Path.Combine(Folder, "zsub"))
+        File.WriteAllText(Path.Combine(Folder, "zsub", "inner.txt"), "inner")
+        Using Host As New Form, Tree As New VellaZa.Controls.DirectoryTree(Folder)
+            Host.Controls.Add(Tree)
+            Host.Show()
+            Assert.Equal({"asub", "zsub", "a.txt", "b.txt"}, Names(Tree.Nodes))
+            Assert.Equal(0, Tree.Nodes(0).Nodes.Count)
+            Assert.Equal(1, Tree.Nodes(1).Nodes.Count)
+            Tree.Nodes(1).Expand()
+            Assert.Equal({"inner.txt"}, Names(Tree.Nodes(1).Nodes))
+            Assert.Equal(2, Tree.ImageList.Images.Count)
+            Host.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FileCopyCopiesAFileLargerThanItsBufferWholeOnce()
+        Dim Folder As String = NewFolder()
+        Dim Data(4999) As Byte
+        Call New Random(1).NextBytes(Data)
+        File.WriteAllBytes(Path.Combine(Folder, "source.bin"), Data)
+        Dim Complete, Failed As Integer
+        Using Copy As New VellaZa.Controls.FileCopyProgress
+            AddHandler Copy.CopyComplete, Sub(Source, Destination) Interlocked.Increment(Complete)
+            AddHandler Copy.CopyFailed, Sub(Source, Destination, Ex) Interlocked.Increment(Failed)
+            Copy.FileCopy(Path.Combine(Folder, "source.bin"), Path.Combine(Folder, "copy.bin"))
+            Assert.True(WaitFor(Function() Complete > 0))
+            Thread.Sleep(200)
+            Assert.Equal(1, Complete)
+            Assert.Equal(0, Failed)
+            Assert.Equal(Data, File.ReadAllBytes(Path.Combine(Folder, "copy.bin")))
+            Assert.Equal(Copy.prgFileCopy.Maximum, Copy.prgFileCopy.Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FileCopyOfAMissingSourceFailsAndAbortCopyAborts()
+        Dim Folder As String = NewFolder()
+        File.WriteAllBytes(Path.Combine(Folder, "large.bin"), New Byte(8 * 1024 * 1024) {})
+        Dim Failed As New List(Of Exception)
+        Dim Aborted, Complete As Integer
+        Using Copy As New VellaZa.Controls.FileCopyProgress
+            AddHandler Copy.CopyFailed, Sub(Source, Destination, Ex) Failed.Add(Ex)
+            AddHandler Copy.CopyAborted, Sub(Source, Destination) Interlocked.Increment(Aborted)
+            AddHandler Copy.CopyComplete, Sub(Source, Destination) Interlocked.Increment(Complete)
+            Copy.FileCopy(Path.Combine(Folder, "missing.bin"), Path.Combine(Folder, "copy.bin"))
+            Assert.IsType(Of FileNotFoundException)(Assert.Single(Failed))
+            Copy.FileCopy(Path.Combine(Folder, "large.bin"), Path.Combine(Folder, "copy.bin"))
+            Copy.AbortCopy()
+            Assert.True(WaitFor(Function() Aborted > 0))
+            Assert.Equal(0, Complete)
+            Assert.Single(Failed)
+        End Using
+    End Sub
+End Class
