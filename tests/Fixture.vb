@@ -24,7 +24,7 @@ Public Module Fixture
         System.IO.File.WriteAllText(Locations.File.Characters, "")
         WoW_BankSite.Core.Characters.Items.Clear()
         WoW_BankSite.Core.Categories.ItemMatches.Clear()
-        Settings.FTPEnable = False
+        Settings.Load()
         Return Folder
     End Function
 
