@@ -54,10 +54,8 @@ Public Class Seperator
                     TextLeft = 8
             End Select
         End If
-        Using Dark As New Pen(SystemColors.ControlDark), Light As New Pen(SystemColors.ControlLightLight)
-            e.Graphics.DrawLine(Dark, 0, LineY, Width, LineY)
-            e.Graphics.DrawLine(Light, 0, LineY + 1, Width, LineY + 1)
-        End Using
+        e.Graphics.DrawLine(SystemPens.ControlDark, 0, LineY, Width, LineY)
+        e.Graphics.DrawLine(SystemPens.ControlLightLight, 0, LineY + 1, Width, LineY + 1)
         If TextSize.Width > 0 Then
             Using Back As New SolidBrush(BackColor), Fore As New SolidBrush(ForeColor)
                 e.Graphics.FillRectangle(Back, TextLeft - 2, 0, TextSize.Width + 4, Height)

@@ -119,9 +119,9 @@ Public Class FtpConnection
     End Sub
 
     Private Sub ReadWorkDir()
-        If SendCommand("PWD") = 2 AndAlso LastReply.IndexOf("""") >= 0 Then
-            _WorkDir = LastReply.Substring(LastReply.IndexOf("""") + 1, LastReply.LastIndexOf("""") - LastReply.IndexOf("""") - 1).Replace("""""", """")
-        End If
+        If SendCommand("PWD") <> 2 Then Exit Sub
+        Dim First As Integer = LastReply.IndexOf("""")
+        If First >= 0 Then _WorkDir = LastReply.Substring(First + 1, LastReply.LastIndexOf("""") - First - 1).Replace("""""", """")
     End Sub
 
     ''' <summary>
@@ -150,9 +150,10 @@ Public Class FtpConnection
             Loop Until Line.StartsWith(LastReply.Substring(0, 3) & " ")
         End If
         Dim ReplyNumber As Short = CShort(LastReply.Substring(0, 3))
-        RaiseEvent ReceivedReply(LastReply, ReplyNumber, ReplyNumber \ 100)
-        If ReplyNumber \ 100 <> 1 Then RaiseEvent CommandCompleted()
-        Return ReplyNumber \ 100
+        Dim ReplyType As Short = ReplyNumber \ 100
+        RaiseEvent ReceivedReply(LastReply, ReplyNumber, ReplyType)
+        If ReplyType <> 1 Then RaiseEvent CommandCompleted()
+        Return ReplyType
     End Function
 End Class
 End Namespace
