@@ -34,11 +34,18 @@ Public Class ControlTests
     <Fact>
     Public Sub FileCopyCopiesAFileLargerThanItsBufferWholeOnce()
         Dim Folder As String = NewFolder()
-        Dim Data(4999) As Byte
+        ' About 600 chunks of the default 512 bytes, copied by a control on a shown form, which only
+        ' the form's thread may touch.
+        Dim Data(299999) As Byte
         Call New Random(1).NextBytes(Data)
         File.WriteAllBytes(Path.Combine(Folder, "source.bin"), Data)
-        Dim Complete, Failed As Integer
-        Using Copy As New VellaZa.Controls.FileCopyProgress
+        Dim Complete, Failed, ChangedElsewhere As Integer
+        Dim FormThread As Thread = Thread.CurrentThread
+        Using Host As New Form, Copy As New VellaZa.Controls.FileCopyProgress
+            Copy.ShowLEDs = True
+            Host.Controls.Add(Copy)
+            Host.Show()
+            AddHandler Copy.picOrange.VisibleChanged, Sub() If Thread.CurrentThread IsNot FormThread Then Interlocked.Increment(ChangedElsewhere)
             AddHandler Copy.CopyComplete, Sub(Source, Destination) Interlocked.Increment(Complete)
             AddHandler Copy.CopyFailed, Sub(Source, Destination, Ex) Interlocked.Increment(Failed)
             Copy.FileCopy(Path.Combine(Folder, "source.bin"), Path.Combine(Folder, "copy.bin"))
@@ -46,8 +53,10 @@ Public Class ControlTests
             Thread.Sleep(200)
             Assert.Equal(1, Complete)
             Assert.Equal(0, Failed)
+            Assert.Equal(0, ChangedElsewhere)
             Assert.Equal(Data, File.ReadAllBytes(Path.Combine(Folder, "copy.bin")))
             Assert.Equal(Copy.prgFileCopy.Maximum, Copy.prgFileCopy.Value)
+            Host.Close()
         End Using
     End Sub
 

@@ -80,7 +80,7 @@ Public Module Fixture
         Dim Deadline As Date = Date.Now.AddSeconds(5)
         Do Until Done() OrElse Date.Now > Deadline
             Application.DoEvents()
-            System.Threading.Thread.Sleep(10)
+            System.Threading.Thread.Sleep(1)
         Loop
         Return Done()
     End Function

@@ -100,15 +100,12 @@ Public Class FileCopyProgress
                     lToCopy = (lLength - lCurrent)
                 End If
 
-                picGreen.Visible = True
-                picOrange.Visible = False
+                ShowProgress(True, False)
                 Reader.Read(Buffer, 0, lToCopy)
-                picGreen.Visible = False
-                picOrange.Visible = True
+                ShowProgress(False, True)
                 Writer.Write(Buffer, 0, lToCopy)
 
                 lCurrent += lToCopy
-                prgFileCopy.Value = lCurrent \ 1024
                 If lCurrent = lLength Then Quit = True
             Loop
             Reader.Close()
@@ -116,8 +113,7 @@ Public Class FileCopyProgress
             Writer.Close()
         Catch Ex
         End Try
-        picGreen.Visible = False
-        picOrange.Visible = False
+        ShowProgress(False, False)
         ' Quit is tested first, so an abort requested after the last chunk still reports
         ' completion. An exception leaves both flags False. These events run on the copy thread.
         If Quit Then
@@ -128,6 +124,20 @@ Public Class FileCopyProgress
             RaiseEvent CopyFailed(_sourceFile, _destinationFile, Ex)
         End If
         CopyThread.Abort()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the LEDs and the bar (lCurrent in whole kilobytes) on the control's own thread: the copy
+    ''' thread hands its updates over with Invoke. A control with no handle yet is updated directly.
+    ''' </summary>
+    Private Sub ShowProgress(ByVal Green As Boolean, ByVal Orange As Boolean)
+        If InvokeRequired Then
+            Invoke(New Action(Of Boolean, Boolean)(AddressOf ShowProgress), Green, Orange)
+        Else
+            picGreen.Visible = Green
+            picOrange.Visible = Orange
+            prgFileCopy.Value = lCurrent \ 1024
+        End If
     End Sub
 
     Public Property ShowLEDs() As Boolean
