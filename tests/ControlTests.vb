@@ -7,7 +7,7 @@ Public Class ControlTests
     End Function
 
     Private Shared Function Names(ByVal Nodes As TreeNodeCollection) As String()
-        Return Nodes.Cast(Of TreeNode).Select(Function(Node) Path.GetFileName(Node.Text)).ToArray
+        Return Nodes.Cast(Of TreeNode).Select(Function(Node) Node.Text).ToArray
     End Function
 
     <Fact>
@@ -27,6 +27,23 @@ Public Class ControlTests
             Tree.Nodes(1).Expand()
             Assert.Equal({"inner.txt"}, Names(Tree.Nodes(1).Nodes))
             Assert.Equal(2, Tree.ImageList.Images.Count)
+            Host.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DirectoryTreeDoubleClickOnAFolderRaisesDirectoryDoubleClicked()
+        Dim Folder As String = NewFolder()
+        Directory.CreateDirectory(Path.Combine(Folder, "sub"))
+        Dim Clicked As New List(Of VellaZa.Controls.DirectoryTree.DirectoryArguments)
+        Using Host As New Form, Tree As New VellaZa.Controls.DirectoryTree(Folder)
+            Host.Controls.Add(Tree)
+            Host.Show()
+            AddHandler Tree.DirectoryDoubleClicked, Sub(Sender, Directory) Clicked.Add(Directory)
+            Tree.SelectedNode = Tree.Nodes(0)
+            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Tree, New Object() {EventArgs.Empty})
+            Assert.Equal("sub", Assert.Single(Clicked).DirectoryName)
+            Assert.Equal(Folder, Clicked(0).Path)
             Host.Close()
         End Using
     End Sub

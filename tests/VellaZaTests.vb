@@ -22,6 +22,15 @@ Public Class IniTests
         Assert.Equal(7, INI.ReadInteger("Missing", "Count", 7, IniFile))
         Assert.False(INI.ReadBoolean("Main", "Missing", False, IniFile))
         Assert.Equal(3L, INI.ReadLong("Main", "Missing", 3, IniFile))
+        Assert.Equal(New Byte() {7}, INI.ReadByteArray("Main", "Missing", 7, IniFile))
+    End Sub
+
+    <Fact>
+    Public Sub CallsWithNoFileNameUseTheSharedFilename()
+        INI.Filename = IniFile
+        Assert.True(INI.Write("Shared", "Key", "value"))
+        Assert.Equal("value", INI.ReadString("Shared", "Key", "", IniFile))
+        Assert.Equal({"Shared"}, INI.GetSectionNames().Cast(Of String).ToArray)
     End Sub
 
     <Fact>
@@ -165,6 +174,15 @@ Public Class GuiTests
     End Sub
 
     <Fact>
+    Public Sub EditLastLineOfATextWithNoLineFeedReplacesItAll()
+        Using Box As New Windows.Forms.RichTextBox
+            Box.Text = "Connecting..."
+            VellaZa.GUI.RichTextBox.EditLastLine(Box, "Connected")
+            Assert.Equal("Connected", Box.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub UncheckAllClearsOnlyTheMenusOwnItems()
         Using Menu As New ContextMenu
             Menu.MenuItems.Add("One").Checked = True
@@ -198,5 +216,15 @@ Public Class ZoneTests
         Zone.Tag = Area
         Zone.Tag = Area
         Assert.Equal({"Name", "Number", "Rectangle", "Rectangle", "Tag", "Tag"}, Raised.ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub ZoneWithACircleSerializes()
+        Dim Formatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+        Using Stream As New MemoryStream
+            Formatter.Serialize(Stream, New VellaZa.Controls.Collections.Zone(New VellaZa.Controls.Collections.Zone.newCircle(10, 20, 5)))
+            Stream.Position = 0
+            Assert.Equal("{10,20,5}", CType(Formatter.Deserialize(Stream), VellaZa.Controls.Collections.Zone).Circle.ToString)
+        End Using
     End Sub
 End Class

@@ -9,7 +9,6 @@ Namespace Controls
 Public Class DirectoryTree
     Inherits System.Windows.Forms.TreeView
 
-    Private _currentPath As String
     Private _selectedFile As String
     Public Event FileSingleClicked(ByVal FileInformation As FileArguments)
     Public Event DirectoryListError(ByVal sender As Object, ByVal Directory As String)
@@ -99,10 +98,6 @@ Public Class DirectoryTree
 
         RaiseEvent BeforeDirectoryListed(Me, sPath)
 
-        ' A trailing backslash is added so child names can be appended when checking for
-        ' grandchildren.
-        _currentPath = VellaZa.IO.Path.AppendBackSlash(sPath)
-
         Try
             'Get the children of this node
             sDirectories = Directory.GetDirectories(sPath)
@@ -152,7 +147,7 @@ Public Class DirectoryTree
 
             ' The last segment of the path becomes the node text, so "C:\Data\a.txt" gives
             ' "a.txt".
-            saStrings = sFile.Split("\")
+            saStrings = sFile.Split(System.IO.Path.DirectorySeparatorChar)
 
             iLevel = saStrings.Length
 
@@ -165,7 +160,7 @@ Public Class DirectoryTree
             ' throws and CheckForEntries returns 0.
             ndTemp.Tag = sPath
             'If contains a child, add the placeholder
-            If CheckForEntries(System.IO.Path.Combine(_currentPath, saStrings(iLevel - 1))) > 0 Then ndTemp.Nodes.Add("_-_=_+_==_")
+            If CheckForEntries(System.IO.Path.Combine(sPath, saStrings(iLevel - 1))) > 0 Then ndTemp.Nodes.Add("_-_=_+_==_")
             'add the new node
             If ParentNode Is Nothing Then
                 Nodes.Add(ndTemp)
@@ -234,6 +229,7 @@ Public Class DirectoryTree
     Private Sub DirectoryTree_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DoubleClick
         Dim oFile As System.IO.FileInfo
         Dim FileArgs As FileArguments
+        Dim DirectoryArgs As DirectoryArguments
         ' Placeholder and error nodes have no Tag, so they are ignored here.
         If SelectedNode Is Nothing OrElse SelectedNode.Tag Is Nothing Then Exit Sub
         If System.IO.File.Exists(System.IO.Path.Combine(SelectedNode.Tag, SelectedNode.Text)) Then
@@ -254,6 +250,10 @@ Public Class DirectoryTree
             FileArgs.LastWriteTime = oFile.LastWriteTime
             oFile = Nothing
             RaiseEvent FileDoubleClicked(FileArgs)
+        Else
+            DirectoryArgs.DirectoryName = SelectedNode.Text
+            DirectoryArgs.Path = CType(SelectedNode.Tag, String)
+            RaiseEvent DirectoryDoubleClicked(Me, DirectoryArgs)
         End If
     End Sub
 

@@ -41,14 +41,14 @@ Public Class RichTextBox
         'edit last line.
         Dim sText As String = rtbControl.Text
         ' LastIndexOf returns -1 when there is no line feed, making lngLen the text length plus
-        ' one.
+        ' one; the last line then starts at 0.
         Dim intIndex As Integer = sText.LastIndexOf(vbLf)
         Dim lngLen As Integer = sText.Length - intIndex
         If lngLen > 5 Then
             ' The removed range starts at the line feed, so Text joins the line before unless it
             ' starts with a line break. Example: "ab" & vbLf & "hello" gives index 2 and length 6,
             ' leaving "ab".
-            rtbControl.SelectionStart = intIndex
+            rtbControl.SelectionStart = Math.Max(intIndex, 0)
             rtbControl.SelectionLength = lngLen
             rtbControl.SelectedText = ""
             AddText(rtbControl, Text)

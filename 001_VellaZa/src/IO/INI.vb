@@ -3,7 +3,7 @@ Imports System.Text
 Namespace IO
 Namespace File
 Public Class INI
-    Private Shared _Filename As String
+    Private Shared _Filename As String = ""
 #Region " API for INI"
     ''' <summary>
     ''' The ANSI variants convert names and values through the system code page. The values that
@@ -21,7 +21,14 @@ Public Class INI
     ''' Buffer size in characters for reads; longer values and section lists are cut off.
     ''' </summary>
     Private Shared MAX_ENTRY As Integer = 32765
-    Public Shared Filename As String = ""
+    Public Shared Property Filename() As String
+        Get
+            Return _Filename
+        End Get
+        Set(ByVal Value As String)
+            _Filename = Value
+        End Set
+    End Property
 
     ''' <summary>
     ''' A filename of "?" selects the shared _Filename.
@@ -60,8 +67,8 @@ Public Class INI
             Return System.Convert.FromBase64String(INI.ReadString(sSection, sKey, CType(sDefault, String), sFilename))
         Catch
         End Try
-        ' The fallback decodes the default's digits; any exception it throws is not caught.
-        Return System.Convert.FromBase64String(CType(sDefault, String))
+        ' A missing key or text that is not Base64 gives the default as a one-byte array.
+        Return New Byte() {sDefault}
     End Function
     Public Shared Function ReadBoolean(ByVal sSection As String, ByVal sKey As String, ByVal sDefault As Boolean, Optional ByVal sFilename As String = "?") As Boolean        ' Read Boolean from INI file
         If sFilename = "?" Then sFilename = _Filename

@@ -193,7 +193,7 @@ Namespace Controls.Collections
     ''' <summary>
     ''' Plain holder with public fields. Editing Point or Radius raises no event on the owning Zone.
     ''' </summary>
-    Public Class newCircle
+    <Serializable()> Public Class newCircle
       Public Point As Point
       Public Radius As Integer
 
