@@ -61,6 +61,22 @@ Public Class BankItemsTests
             Assert.False(Dialog.Visible)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub SettingARowWritesBackOnlyThatCharactersItemOfTheName()
+        Bank.Add("Eastvale", "Dara", "2589", "INV_Fabric_Linen_01", "Linen Cloth", "7", "0")
+        Bank.Items.Sort()
+        Using Dialog As New WoW_BankSite.Forms.frmBankItems
+            Dialog.Show()
+            Dialog.lvwBankItems.Items(0).Selected = True
+            Dialog.cboCategory.SelectedIndex = 1
+            Dialog.cmdSave.PerformClick()
+        End Using
+        Dim Lines As String() = File.ReadAllLines(Locations.File.OutputFile)
+        Assert.Equal(3, Lines.Length)
+        Assert.Single(Lines, Function(Line) Line.Contains("CHARACTERNAME=Anna" & vbTab & "ITEMID=2589"))
+        Assert.Single(Lines, Function(Line) Line.Contains("CHARACTERNAME=Dara" & vbTab & "ITEMID=2589"))
+    End Sub
 End Class
 
 Public Class FtpSettingsTests

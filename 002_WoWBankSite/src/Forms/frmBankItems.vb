@@ -192,9 +192,9 @@ Public Class frmBankItems
         For Each item As ListViewItem In lvwBankItems.Items
             If item.Selected Then
                 Dim nBankItem As WoW_BankSite.Core.Bank.BankItem = CType(item.Tag, WoW_BankSite.Core.Bank.BankItem)
-                ' BinarySearch expects Core.Bank.Items to be sorted in the order its comparer
-                ' uses.
-                Dim nBankItemIndex As Integer = Core.Bank.Items.BinarySearch(nBankItem)
+                ' The row's Tag is the very object held in Core.Bank.Items, so IndexOf finds its own
+                ' index even when another character holds an item of the same name.
+                Dim nBankItemIndex As Integer = Core.Bank.Items.IndexOf(nBankItem)
 
                 ' Text without "(" after its first character is treated as typed input. Val reads
                 ' its leading number, so "15x" is stored as "15" and "abc" as "0".
@@ -224,7 +224,7 @@ Public Class frmBankItems
             For Each item As ListViewItem In lvwBankItems.Items
                 If item.Selected Then
                     Dim nBankItem As WoW_BankSite.Core.Bank.BankItem = CType(item.Tag, WoW_BankSite.Core.Bank.BankItem)
-                    Dim nBankItemIndex As Integer = Core.Bank.Items.BinarySearch(nBankItem)
+                    Dim nBankItemIndex As Integer = Core.Bank.Items.IndexOf(nBankItem)
 
                     item.SubItems(3).Text = cboCategory.SelectedItem.ToString
                     nBankItem.Category = cboCategory.SelectedItem.ToString
