@@ -96,4 +96,42 @@ Public Class ControlTests
             Assert.Single(Failed)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub FileCopyThatFailsReleasesBothFiles()
+        Dim Source As String = Path.Combine(NewFolder(), "source.bin")
+        File.WriteAllBytes(Source, New Byte(99999) {})
+        Dim Failed As New List(Of Exception)
+        Using Copy As New VellaZa.Controls.FileCopyProgress
+            AddHandler Copy.CopyFailed, Sub(From, Destination, Ex) Failed.Add(Ex)
+            ' A destination folder that does not exist, then a destination where every write fails.
+            Copy.FileCopy(Source, Path.Combine(Path.GetDirectoryName(Source), "missing", "copy.bin"))
+            Assert.IsType(Of DirectoryNotFoundException)(Assert.Single(Failed))
+            File.Open(Source, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
+            Copy.FileCopy(Source, "/dev/full")
+            Assert.True(WaitFor(Function() Failed.Count = 2))
+            Assert.IsType(Of IOException)(Failed(1))
+            File.Open(Source, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
+            Call New FileStream("/dev/full", FileMode.Open, FileAccess.Write).Dispose()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FileCopyStartedByTheCompleteHandlerRunsToItsEnd()
+        Dim Folder As String = NewFolder()
+        Dim Data(999999) As Byte
+        Call New Random(2).NextBytes(Data)
+        File.WriteAllBytes(Path.Combine(Folder, "large.bin"), Data)
+        File.WriteAllText(Path.Combine(Folder, "small.txt"), "small")
+        Dim Completed As New List(Of String)
+        Using Copy As New VellaZa.Controls.FileCopyProgress
+            AddHandler Copy.CopyComplete, Sub(Source, Destination)
+                                              Completed.Add(Destination)
+                                              If Completed.Count = 1 Then Copy.FileCopy(Path.Combine(Folder, "large.bin"), Path.Combine(Folder, "copy.bin"))
+                                          End Sub
+            Copy.FileCopy(Path.Combine(Folder, "small.txt"), Path.Combine(Folder, "small-copy.txt"))
+            Assert.True(WaitFor(Function() Completed.Count = 2))
+            Assert.Equal(Data, File.ReadAllBytes(Path.Combine(Folder, "copy.bin")))
+        End Using
+    End Sub
 End Class

@@ -94,6 +94,7 @@ Public Class PathAndFileTests
     <Fact>
     Public Sub PathStringsAreBuiltAsDocumented()
         Assert.Equal("C:\A\B\", VellaZa.IO.Path.AppendBackSlash("C:\A\B"))
+        Assert.Equal("\\server\share\", VellaZa.IO.Path.AppendBackSlash("\\server\share"))
         Assert.Equal("C:\A\", VellaZa.IO.Path.BackOnePath("C:\A\B"))
         Assert.Equal("downloads", VellaZa.IO.Path.GetLastPath("c:\Labo\scripts\downloads"))
         Assert.Equal("a.TXT", VellaZa.IO.Path.AppendExtension("a.TXT", "txt"))
@@ -106,6 +107,7 @@ Public Class PathAndFileTests
         Directory.CreateDirectory(Path.Combine(Folder, "sub"))
         Assert.True(VellaZa.IO.Path.CreateFile(Path.Combine(Folder, "sub", "inner.txt"), "inner"))
         Assert.True(VellaZa.IO.Path.CreateFile(Path.Combine(Folder, "top.txt")))
+        Assert.Equal({"top.txt"}, VellaZa.IO.Path.GetFilesAsListviewItems(Folder, "*.*").Select(Function(Item) Item.Text).ToArray)
         Assert.Equal("inner", File.ReadAllText(Path.Combine(Folder, "sub", "inner.txt")))
         Assert.Equal({Path.Combine(Folder, "top.txt"), Path.Combine(Folder, "sub", "inner.txt")}, VellaZa.IO.Path.RecurseDirectory(Folder).Cast(Of String).ToArray)
         VellaZa.IO.Path.DeleteAllFilesInDirectory(Folder)

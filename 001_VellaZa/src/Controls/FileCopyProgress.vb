@@ -57,6 +57,7 @@ Public Class FileCopyProgress
         Dim Ex As Exception
         picGreen.Visible = False
         picOrange.Visible = False
+        fsRead = Nothing
         Try
             fsRead = New FileStream(SourceFile, FileMode.Open, FileAccess.Read)
             ' FileMode.Create truncates an existing destination file.
@@ -65,6 +66,8 @@ Public Class FileCopyProgress
             Writer = New BinaryWriter(fsWrite)
             lLength = fsRead.Length
         Catch Ex
+            ' A destination that cannot be opened must not leave the source open.
+            If Not fsRead Is Nothing Then fsRead.Close()
             RaiseEvent CopyFailed(SourceFile, DestinationFile, Ex)
             Exit Sub
         End Try
@@ -112,10 +115,19 @@ Public Class FileCopyProgress
             Writer.Flush()
             Writer.Close()
         Catch Ex
+            ' A failed read or write still releases both files. Closing the destination retries
+            ' the flush, which may fail the same way; the file is released all the same.
+            Reader.Close()
+            Try
+                Writer.Close()
+            Catch
+            End Try
         End Try
         ShowProgress(False, False)
         ' Quit is tested first, so an abort requested after the last chunk still reports
-        ' completion. An exception leaves both flags False. These events run on the copy thread.
+        ' completion. An exception leaves both flags False. These events run on the copy thread,
+        ' and a handler may start the next copy, so the thread ended here is this one and not the
+        ' one CopyThread now names.
         If Quit Then
             RaiseEvent CopyComplete(_sourceFile, _destinationFile)
         ElseIf _abortCopy Then
@@ -123,7 +135,7 @@ Public Class FileCopyProgress
         Else
             RaiseEvent CopyFailed(_sourceFile, _destinationFile, Ex)
         End If
-        CopyThread.Abort()
+        Thread.CurrentThread.Abort()
     End Sub
 
     ''' <summary>

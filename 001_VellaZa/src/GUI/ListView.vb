@@ -54,10 +54,14 @@ Public Class ListView
         ' Prohibiting DTDs makes a file that contains one fail to load rather than expand its
         ' entities.
         xtr.DtdProcessing = System.Xml.DtdProcessing.Prohibit
-        data = CType(serializer.Deserialize(xtr), TreeViewData)
-        data.PopulateTree(TreeViewControl)
-        xtr.Close()
-        fs.Close()
+        ' A file that fails to load is still closed before the error reaches the caller.
+        Try
+            data = CType(serializer.Deserialize(xtr), TreeViewData)
+            data.PopulateTree(TreeViewControl)
+        Finally
+            xtr.Close()
+            fs.Close()
+        End Try
         fs = Nothing
     End Sub
     Public Shared Sub SaveTreeviewContents(ByVal TreeViewControl As System.Windows.Forms.TreeView, ByVal Filename As String)
@@ -69,9 +73,14 @@ Public Class ListView
         fs = New System.IO.FileStream(Filename, System.IO.FileMode.Create)
         ' A Nothing encoding makes XmlTextWriter write UTF-8 without an encoding attribute.
         xtw = New System.Xml.XmlTextWriter(fs, Nothing)
-        serializer.Serialize(xtw, New TreeViewData(TreeViewControl))
-        xtw.Close()
-        fs.Close()
+        ' A tree that fails to serialize still has its file closed before the error reaches the
+        ' caller.
+        Try
+            serializer.Serialize(xtw, New TreeViewData(TreeViewControl))
+        Finally
+            xtw.Close()
+            fs.Close()
+        End Try
         fs = Nothing
     End Sub
 End Class

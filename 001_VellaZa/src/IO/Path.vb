@@ -5,10 +5,10 @@ Public Class Path
     Public Shared Function AppendBackSlash(ByVal sPath As String) As String
         ' Output C:\Folder1\Folder2\
         Dim sReturn As String = sPath
-        ' Replacing "\\" collapses doubled backslashes anywhere, so "\\server\share" becomes
-        ' "\server\share\".
+        ' Doubled backslashes collapse after the first character, so "C:\\A" becomes "C:\A\" while
+        ' "\\server\share" keeps its leading pair and becomes "\\server\share\".
         If Right(sPath, 1) <> "\" Then sReturn &= "\"
-        Return sReturn.Replace("\\", "\")
+        Return Left(sReturn, 1) & Mid(sReturn, 2).Replace("\\", "\")
     End Function
     Public Shared Function AppendExtension(ByVal Path As String, ByVal Extension As String) As String
         Dim tmpPath As String = Path.ToLower
@@ -71,9 +71,10 @@ Public Class Path
             For i = 0 To Files.Length - 1
                 Try
                     ' Drops files that the search pattern matches but whose names do not end with
-                    ' the pattern's extension; the comparison is case-sensitive. A pattern without
-                    ' a dot throws here, and the catch lists the file anyway.
-                    If Files(i).EndsWith(Ext(T).Substring(Ext(T).LastIndexOf("."))) Then
+                    ' the pattern's extension; the comparison is case-sensitive. An extension of *,
+                    ' as in "*.*", keeps every file. A pattern without a dot throws here, and the
+                    ' catch lists the file anyway.
+                    If Files(i).EndsWith(Ext(T).Substring(Ext(T).LastIndexOf("."))) OrElse Ext(T).EndsWith(".*") Then
                         item = New System.Windows.Forms.ListViewItem
                         item.Text = System.IO.Path.GetFileName(Files(i))
                         item.Tag = "FILE"
@@ -118,27 +119,30 @@ Public Class Path
         Dim Files() As String = System.IO.Directory.GetFiles(Directory)
         If Files.Length = 0 Then Exit Sub
 
-        ' The first failed deletion ends the loop, and later files stay; subdirectories are never
+        ' A file that cannot be deleted stays and the loop goes on; subdirectories are never
         ' touched.
-        Try
-            For i = 0 To Files.Length - 1
+        For i = 0 To Files.Length - 1
+            Try
                 System.IO.File.Delete(Files(i))
-            Next
-        Catch ex As Exception
-            'unable to delete a file
-        End Try
+            Catch ex As Exception
+                'unable to delete a file
+            End Try
+        Next
     End Sub
     'text file functions
     Public Shared Function CreateFile(ByVal Filename As String, Optional ByVal Data As String = Nothing) As Boolean
         Try
             ' CreateText overwrites an existing file and writes UTF-8; any exception returns
-            ' False.
+            ' False, and the file is closed either way.
             Dim tmp As System.IO.TextWriter = System.IO.File.CreateText(Filename)
-            If Data IsNot Nothing Then
-                tmp.Write(Data)
-                tmp.Flush()
-            End If
-            tmp.Close()
+            Try
+                If Data IsNot Nothing Then
+                    tmp.Write(Data)
+                    tmp.Flush()
+                End If
+            Finally
+                tmp.Close()
+            End Try
             tmp = Nothing
             Return True
         Catch ex As Exception
