@@ -45,9 +45,10 @@ Public Class ParseTests
         Assert.Equal({"Linen Cloth", "Silverleaf"}, Items.Select(Function(Item) Item.Name).ToArray)
         Assert.Equal({"Northwind", "Anna", "2589", "INV_Fabric_Linen_01", "20", "0"}, {Items(0).Server, Items(0).Character, Items(0).ID, Items(0).Icon, Items(0).Count, Items(0).EKP})
         Bank.Clear()
-        ' Cara's 1000 Wool Cloth has a four-digit count and is skipped.
+        ' Cara's 1000 Wool Cloth has a four-digit count and is skipped; her Gladius has no count line.
         Parse.GetCharacterBankItems("Southwind", "Cara")
-        Assert.Equal("Gladius", Assert.Single(Bank.Items.Cast(Of Bank.BankItem)).Name)
+        Dim Gladius As Bank.BankItem = Assert.Single(Bank.Items.Cast(Of Bank.BankItem))
+        Assert.Equal({"Gladius", "1", "2488"}, {Gladius.Name, Gladius.Count, Gladius.ID})
     End Sub
 End Class
 
@@ -99,11 +100,12 @@ Public Class CharactersTests
     End Sub
 
     <Fact>
-    Public Sub DoSelectionCopiesTheStoredSelectionByCharacter()
+    Public Sub DoSelectionCopiesTheStoredSelectionByServerAndCharacter()
         Dim Folder As String = NewDataFolder()
         WriteSavedVariables(Folder)
         NewMain()
         Characters.Add("Northwind", "Bert", False)
+        Characters.Add("Southwind", "Bert", True)
         Characters.Add("Northwind", "Anna", True)
         Parse.LoadBankItemsRaw()
         Parse.GetCharacterNames()

@@ -29,7 +29,8 @@ Public Module Fixture
     End Function
 
     ''' <summary>
-    ''' Anna and Bert on Northwind, Cara on Southwind; Cara's 1000 Wool Cloth has a four-digit count.
+    ''' Anna and Bert on Northwind, Cara on Southwind; Cara's 1000 Wool Cloth has a four-digit count,
+    ''' and her single Gladius has no count line.
     ''' </summary>
     Public Function WriteSavedVariables(ByVal Folder As String) As String
         Dim Text As New System.Text.StringBuilder("Other_Save = {" & vbLf & "}" & vbLf & "BankItems_Save = {" & vbLf)
@@ -51,7 +52,7 @@ Public Module Fixture
         Return vbTab & vbTab & "[1] = {" & vbLf & _
                vbTab & vbTab & vbTab & "[""icon""] = ""Interface\\Icons\\" & Icon & """," & vbLf & _
                vbTab & vbTab & vbTab & "[""link""] = ""|cffffffff|Hitem:" & ID & ":0:0:0|h[" & Name & "]|h|r""," & vbLf & _
-               vbTab & vbTab & vbTab & "[""count""] = " & Count & "," & vbLf & _
+               If(Count = 1, "", vbTab & vbTab & vbTab & "[""count""] = " & Count & "," & vbLf) & _
                vbTab & vbTab & "}," & vbLf
     End Function
 

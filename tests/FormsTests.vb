@@ -51,6 +51,18 @@ Public Class BankItemsTests
     End Sub
 
     <Fact>
+    Public Sub SelectingAnItemWithNoEkpValuesLeavesTheEkpBoxBlank()
+        File.WriteAllText(Locations.File.EKP, "")
+        Using Dialog As New WoW_BankSite.Forms.frmBankItems
+            Dialog.Show()
+            Dialog.lvwBankItems.Items(0).Selected = True
+            Assert.Equal("Cloth", Dialog.cboCategory.Text)
+            Assert.Equal(-1, Dialog.cboEKP.SelectedIndex)
+            Dialog.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SaveWritesBanksiteTxtAndCloses()
         Using Dialog As New WoW_BankSite.Forms.frmBankItems
             Dialog.Show()

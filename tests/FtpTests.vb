@@ -101,6 +101,29 @@ Public Class FtpTests
     End Sub
 
     <Fact>
+    Public Sub CloseBoxWaitsUntilTheUploadHasFinished()
+        File.WriteAllText(Locations.File.OutputFile, "ITEMNAME=Linen Cloth" & vbCrLf)
+        Dim Upload As New WoW_BankSite.Forms.frmFTP
+        Dim Tries As Integer
+        Using Timer As New Timer
+            Timer.Interval = 1
+            AddHandler Timer.Tick, Sub()
+                                       If Not Upload.Visible Then Exit Sub
+                                       Tries += 1
+                                       Upload.Close()
+                                   End Sub
+            Timer.Start()
+            Upload.Show()
+        End Using
+        Assert.NotEqual(0, Tries)
+        Assert.True(Upload.Visible)
+        Assert.Equal("Disconnected.", Log(Upload).Last)
+        Assert.True(File.Exists(Path.Combine(Server.Folder, "site", "banksite.txt")))
+        Upload.Close()
+        Assert.True(Upload.IsDisposed)
+    End Sub
+
+    <Fact>
     Public Sub WrongPasswordLogsTheHelpText()
         Settings.FTP.Password = VellaZa.Cryptography.Coding.EncryptString("wrong", Settings.EncKey, Settings.EncIV)
         Using Upload As WoW_BankSite.Forms.frmFTP = RunUpload()

@@ -117,8 +117,9 @@ Public Class Characters
 	End Sub
 
 	''' <summary>
-	''' Copies stored selections onto the lvwCharacters check boxes. Rows with no matching entry
-	''' keep their check state, and when several entries match, the last one wins.
+	''' Copies stored selections onto the lvwCharacters check boxes, matching each row's server (its
+	''' text) and character (sub-item 1). Rows with no matching entry keep their check state, and when
+	''' several entries match, the last one wins.
 	''' </summary>
 	Public Shared Sub DoSelection()
 		'Update our selection
@@ -129,7 +130,7 @@ Public Class Characters
 
 			For Each [Char] In WoW_BankSite.Core.Characters.Items
 
-				If ([Char].Name = lvwItem.SubItems(1).Text) Then
+				If ([Char].Name = lvwItem.SubItems(1).Text) AndAlso ([Char].Server = lvwItem.Text) Then
 					lvwItem.Checked = [Char].Selected
 				End If
 

@@ -143,6 +143,12 @@ Public Class Parse
             If (rgxItemID.IsMatch(WoW_BankSite.Core.Parse.BankItemsRaw(loopVar))) Then
                 Itemcomplete = False
                 additionalLines = 1
+                ' Each item starts afresh: a single stack has no count line, and an item without an
+                ' icon or link line keeps those empty rather than the previous item's.
+                ItemCount = "1"
+                ItemIcon = ""
+                ItemName = ""
+                ItemID = ""
 
                 Do While Itemcomplete = False
 

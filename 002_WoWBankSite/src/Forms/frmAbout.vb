@@ -48,7 +48,7 @@ Namespace Forms
             Rnd = New Random
             Dim LeftColor, RightColor As System.Drawing.Color
 
-            Select Case (Rnd.Next(0, 6))
+            Select Case (Rnd.Next(0, 7))
                 Case 0
                     LeftColor = Color.LightSkyBlue
                     RightColor = Color.Azure

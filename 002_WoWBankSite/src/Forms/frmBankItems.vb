@@ -174,9 +174,9 @@ Public Class frmBankItems
                 End If
             Next
 
-            ' A value that matches no list entry shows the first entry. The item's own value stays
-            ' unchanged.
-            If Not fFound Then cboEKP.SelectedIndex = 0
+            ' A value that matches no list entry shows the first entry, if the list has one. The
+            ' item's own value stays unchanged.
+            If Not fFound AndAlso cboEKP.Items.Count > 0 Then cboEKP.SelectedIndex = 0
 
             UserFired = True
         End If

@@ -62,6 +62,12 @@ Partial Public Class frmFTP
     End Sub
 
     Private Sub frmFTP_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        ' The log pumps messages during the transfer, so the close box waits, like Close, until
+        ' Load has finished.
+        If Not cmdClose.Enabled Then
+            e.Cancel = True
+            Exit Sub
+        End If
         INI.Write("FTP", "Auto-Close Window When Successful", chkAutoClose.Checked, WoW_BankSite.Common.Locations.File.Settings)
         WoW_BankSite.Common.Forms.FTP = Nothing
     End Sub

@@ -116,8 +116,11 @@ Public Class frmMain
 
         'Shows the frmBankItems dialog..
         Common.Forms.BankItems = New frmBankItems
-        ' ShowDialog blocks until the dialog closes, so "Ready." is restored only afterwards.
-        Common.Forms.BankItems.ShowDialog()
+        ' ShowDialog blocks until the dialog closes, so "Ready." is restored only afterwards. The
+        ' closed dialog is then disposed, though its Closing handler has already cleared the field.
+        Using Common.Forms.BankItems
+            Common.Forms.BankItems.ShowDialog()
+        End Using
 
         'Done..
         GUI.Status("Ready.")
@@ -125,7 +128,9 @@ Public Class frmMain
 
     Private Sub cmdFTP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFTP.Click
         Common.Forms.FTPSettings = New frmFTPSettings
-        Common.Forms.FTPSettings.ShowDialog()
+        Using Common.Forms.FTPSettings
+            Common.Forms.FTPSettings.ShowDialog()
+        End Using
     End Sub
 
 #End Region
@@ -191,7 +196,9 @@ Public Class frmMain
 
     Private Sub lnkAbout_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkAbout.LinkClicked
         Common.Forms.About = New frmAbout
-        Common.Forms.About.ShowDialog()
+        Using Common.Forms.About
+            Common.Forms.About.ShowDialog()
+        End Using
     End Sub
 
 #End Region
