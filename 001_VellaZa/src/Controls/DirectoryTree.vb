@@ -88,7 +88,6 @@ Public Class DirectoryTree
     Private Sub ScanFiles(ByVal sPath As String, Optional ByVal ParentNode As TreeNode = Nothing, Optional ByVal DisplayPathNotFound As Boolean = True)
         Dim sDirectory As String
         Dim sDirectories() As String
-        Dim alDirectories As New ArrayList
         Dim alDirectoriesAndFiles As New ArrayList
         Dim sFiles() As String
         Dim sFile As String
@@ -119,15 +118,10 @@ Public Class DirectoryTree
         'Iterate over the children, if there are any
         For Each sDirectory In sDirectories
             'Add this directory to the local list of directories
-            alDirectories.Add(sDirectory)
+            alDirectoriesAndFiles.Add(sDirectory)
         Next
 
         For Each sDirectory In sFiles
-            alDirectories.Add(sDirectory)
-        Next
-
-        'Iterate over the children, if there are any
-        For Each sDirectory In alDirectories
             alDirectoriesAndFiles.Add(sDirectory)
         Next
 

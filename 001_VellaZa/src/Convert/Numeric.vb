@@ -32,7 +32,7 @@ Public Class Numeric
     Return EncloseCharacter & StringToEnclose & EncloseCharacter
   End Function
   Public Shared Function EncloseInteger(ByVal NumberToEnclose As String, ByVal EncloseCharacter As String) As String
-    Return EncloseCharacter & NumberToEnclose.ToString & EncloseCharacter
+    Return EncloseCharacter & NumberToEnclose & EncloseCharacter
   End Function
 
 End Class

@@ -3,34 +3,34 @@ Imports System.Security.Cryptography
 Namespace Cryptography
 Public Class Coding
   Public Shared Function Base64Encode(ByVal Text As String) As String
-    Dim ItemToDecride As String = ""
+    Dim Encoded As String = ""
     If Text.Length > 0 Then
       Try
         ' ASCII turns every non-ASCII character into "?", so such text does not survive a round
         ' trip. Empty text returns "".
-        ItemToDecride = System.Convert.ToBase64String(System.Text.Encoding.ASCII.GetBytes(Text.ToCharArray))
+        Encoded = System.Convert.ToBase64String(System.Text.Encoding.ASCII.GetBytes(Text.ToCharArray))
       Catch ex As Exception
-        ItemToDecride = Text
+        Encoded = Text
       End Try
     End If
-    Return ItemToDecride
+    Return Encoded
   End Function
 
   Public Shared Function Base64Decode(ByVal Text As String) As String
-    Dim ItemToDecride As String
-    ' Empty text leaves ItemToDecride unassigned, so Nothing is returned here, whereas
+    Dim Decoded As String
+    ' Empty text leaves Decoded unassigned, so Nothing is returned here, whereas
     ' Base64Encode returns "".
     If Text.Length > 0 Then
       Try
         Dim DecipherMe() As Byte = System.Convert.FromBase64String(Text)
-        ItemToDecride = System.Text.Encoding.ASCII.GetString(DecipherMe)
+        Decoded = System.Text.Encoding.ASCII.GetString(DecipherMe)
       Catch ex As Exception
         ' Input that is not valid Base64 comes back unchanged, so callers cannot tell decoded from
         ' undecoded text.
-        ItemToDecride = Text
+        Decoded = Text
       End Try
     End If
-    Return ItemToDecride
+    Return Decoded
   End Function
 
   'iv must be 128 bits

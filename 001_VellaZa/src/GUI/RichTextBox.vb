@@ -10,8 +10,6 @@ Public Class RichTextBox
         AddText(rtbControl, "", Text, Nothing)
     End Sub
     Public Shared Sub AddText(ByVal rtbControl As System.Windows.Forms.RichTextBox, ByVal Prefix As String, ByVal Text As String, ByVal TextColor As System.Drawing.Color)
-        Dim st As String = Text
-
         'set color for this line/words.
         rtbControl.SelectionColor = TextColor
         ' The prefix is bold and the text regular, both in TextColor; each font is built from the
@@ -19,7 +17,7 @@ Public Class RichTextBox
         rtbControl.SelectionFont = New Font(rtbControl.Font.Name, rtbControl.Font.Size, FontStyle.Bold) 'bold for prefix
         rtbControl.AppendText(Prefix)
         rtbControl.SelectionFont = New Font(rtbControl.Font.Name, rtbControl.Font.Size, FontStyle.Regular) 'not bold for the text
-        rtbControl.AppendText(st)
+        rtbControl.AppendText(Text)
     End Sub
     Public Shared Sub AddText(ByVal RTB As System.Windows.Forms.RichTextBox, ByVal Text As String, ByVal Style As FontStyle, ByVal Color As System.Drawing.Color)
         'move the caret at the end

@@ -3,8 +3,7 @@ Public Class Drive
     Public Shared Function EnoughSpaceOnDriveForFileInBytes(ByVal Drive As String, ByVal Filename As String) As Boolean
         ' FileInfo.Length throws when the file does not exist.
         Dim fi As New System.IO.FileInfo(Filename)
-        Dim d As New VellaZa.Win32.Kernel32.FreeDiskSpace
-        d = VellaZa.Win32.Kernel32.GetFreeDiskSpace(Drive)
+        Dim d As VellaZa.Win32.Kernel32.FreeDiskSpace = VellaZa.Win32.Kernel32.GetFreeDiskSpace(Drive)
         If d Is Nothing Then
             fi = Nothing
             Return False

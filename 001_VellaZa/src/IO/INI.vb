@@ -37,20 +37,18 @@ Public Class INI
         If sFilename = "?" Then sFilename = _Filename
         Dim S As New StringBuilder(MAX_ENTRY)
         ' The buffer receives the value, or sDefault when the section or key is missing.
-        Dim length As Integer = GetPrivateProfileString(sSection, sKey, sDefault, S, MAX_ENTRY, sFilename)
+        GetPrivateProfileString(sSection, sKey, sDefault, S, MAX_ENTRY, sFilename)
         Return S.ToString
     End Function
     Public Shared Function ReadInteger(ByVal sSection As String, ByVal sKey As String, ByVal iDefault As Integer, Optional ByVal sFilename As String = "?") As Integer        ' Read Integer from INI file
         If sFilename = "?" Then sFilename = _Filename
-        Dim i As Integer = iDefault
         ' iDefault comes back when the key is missing.
-        i = GetPrivateProfileInt(sSection, sKey, iDefault, sFilename)
-        Return i
+        Return GetPrivateProfileInt(sSection, sKey, iDefault, sFilename)
     End Function
     Public Shared Function ReadDecimal(ByVal sSection As String, ByVal sKey As String, ByVal iDefault As Decimal, Optional ByVal sFilename As String = "?") As Decimal        ' Read Decimal from INI file
         If sFilename = "?" Then sFilename = _Filename
         Dim S As New StringBuilder(MAX_ENTRY)
-        Dim length As Integer = GetPrivateProfileString(sSection, sKey, iDefault.ToString, S, MAX_ENTRY, sFilename)
+        GetPrivateProfileString(sSection, sKey, iDefault.ToString, S, MAX_ENTRY, sFilename)
         ' Convert.ToDecimal uses the current culture and throws on text that is not a number.
         Return System.Convert.ToDecimal(S.ToString)
     End Function
@@ -95,17 +93,13 @@ Public Class INI
     End Function
     Public Shared Function DeleteKey(ByVal sSection As String, ByVal sKey As String, Optional ByVal sFilename As String = "?") As Boolean        ' Delete Key from INI file
         If sFilename = "?" Then sFilename = _Filename
-        Dim ret As Boolean
         ' Passing Nothing as the value deletes the key.
-        ret = (WritePrivateProfileString(sSection, sKey, Nothing, sFilename) <> 0)
-        Return ret
+        Return WritePrivateProfileString(sSection, sKey, Nothing, sFilename) <> 0
     End Function
     Public Shared Function DeleteSection(ByVal sSection As String, Optional ByVal sFilename As String = "?") As Boolean        ' Delete Section from INI file
         If sFilename = "?" Then sFilename = _Filename
-        Dim ret As Boolean
         ' Passing Nothing as the section content deletes the whole section.
-        ret = (WritePrivateProfileSection(sSection, Nothing, sFilename) <> 0)
-        Return ret
+        Return WritePrivateProfileSection(sSection, Nothing, sFilename) <> 0
     End Function
     Public Shared Function GetSectionNames(Optional ByVal sFilename As String = "?") As System.Collections.ArrayList
         If sFilename = "?" Then sFilename = _Filename

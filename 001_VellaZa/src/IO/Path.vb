@@ -82,7 +82,6 @@ Public Class Path
                     End If
                 Catch ex As Exception
                     Dim listItem As New System.Windows.Forms.ListViewItem
-                    listItem = New System.Windows.Forms.ListViewItem
                     listItem.Text = System.IO.Path.GetFileName(Files(i))
                     listItem.Tag = "FILE"
                     Result.Add(listItem)

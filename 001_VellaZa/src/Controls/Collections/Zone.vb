@@ -1,4 +1,3 @@
-Imports VellaZa.Controls.Collections
 Imports System.Drawing
 
 Namespace Controls.Collections
@@ -186,8 +185,8 @@ Namespace Controls.Collections
       Me.Number = Number
       Me.Rectangle = Rectangle
     End Sub
-    Public Sub New(ByVal Cirle As newCircle)
-      Circle = Cirle
+    Public Sub New(ByVal Circle As newCircle)
+      Me.Circle = Circle
     End Sub
 
     ''' <summary>
