@@ -17,7 +17,7 @@ Public Class Categories
 	Public Shared Sub Add(ByVal ItemName As String, ByVal CategoryName As String, ByVal EKP As String)
 
 		Dim newItemCategory As New WoW_BankSite.Core.Categories.ItemCategory(ItemName, CategoryName, EKP)
-		Dim AddNew As Boolean = False
+		Dim ItemExists As Boolean = False
 
 		Dim thisCategory As WoW_BankSite.Core.Categories.ItemCategory
 		Dim ItemCatKeys As DictionaryEntry
@@ -31,15 +31,12 @@ Public Class Categories
 				' entry itself.
 				thisCategory.CategoryName = CategoryName
 				thisCategory.EKP = EKP
-				ItemCatKeys.Key = ItemName
-				ItemCatKeys.Value = thisCategory
-				' True here means a match was updated, so nothing is added below.
-				AddNew = True
+				ItemExists = True
 			End If
 
 		Next
 
-		If (AddNew = False) Then
+		If (ItemExists = False) Then
 			Categories.ItemMatches.Add(ItemName, newItemCategory)
 		End If
 
@@ -56,9 +53,9 @@ Public Class Categories
             aLine = ItemCategoryFile.ReadLine
 			If aLine.Length > 0 Then
 				Dim thisCategory As New WoW_BankSite.Core.Categories.ItemCategory
-				thisCategory.ItemName = CType(VellaZa.String.Parse.GetValue(aLine, "ITEM", Chr(9), "="), String)
-				thisCategory.CategoryName = CType(VellaZa.String.Parse.GetValue(aLine, "CATEGORY", Chr(9), "="), String)
-				thisCategory.EKP = CType(VellaZa.String.Parse.GetValue(aLine, "EKP", Chr(9), "="), String)
+				thisCategory.ItemName = VellaZa.String.Parse.GetValue(aLine, "ITEM", Chr(9), "=")
+				thisCategory.CategoryName = VellaZa.String.Parse.GetValue(aLine, "CATEGORY", Chr(9), "=")
+				thisCategory.EKP = VellaZa.String.Parse.GetValue(aLine, "EKP", Chr(9), "=")
 
                 'If the item has no defined EKP, default it to 1
                 If thisCategory.EKP.Length = 0 Then

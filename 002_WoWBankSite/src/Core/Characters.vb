@@ -46,8 +46,8 @@ Public Class Characters
 
 			If (aLine.Length > 0) Then
                 Dim Character As New WoW_BankSite.Core.Characters.Character
-                Character.Name = CType(VellaZa.String.Parse.GetValue(aLine, "NAME", Chr(9), "="), String)
-                Character.Server = CType(VellaZa.String.Parse.GetValue(aLine, "SERVER", Chr(9), "="), String)
+                Character.Name = VellaZa.String.Parse.GetValue(aLine, "NAME", Chr(9), "=")
+                Character.Server = VellaZa.String.Parse.GetValue(aLine, "SERVER", Chr(9), "=")
                 Character.Selected = CType(VellaZa.String.Parse.GetValue(aLine, "SELECTED", Chr(9), "="), Boolean)
 
                 Try

@@ -23,7 +23,6 @@ Public Class Parse
 		Dim aLine As String
 	 	Dim FoundDataStart As Boolean = False, FoundDataEnd As Boolean = False
         Dim SavedVariables As TextReader = File.OpenText(WoW_BankSite.Common.Locations.File.WoW_SavedVariables)
-		Dim rgxCharacterSplitter() As Char = {Chr(32), Chr(9)}
 
         WoW_BankSite.Common.Forms.Main.lvwCharacters.Items.Clear()
 		WoW_BankSite.Core.Parse.BankItemsRaw.Clear()
@@ -86,7 +85,7 @@ Public Class Parse
 		' A header line holds ["Name|Server"]. The pattern needs the brackets, the quotes and a
 		' bar.
 		Dim rgxChar As New System.Text.RegularExpressions.Regex("\[\"".*\|.*\""\]")
-		Dim rgxCharacterSplitter() As Char = {Chr(91), Chr(123), Chr(125), Chr(93), Chr(32), Chr(61), Chr(9), Chr(34)}
+		Dim HeaderTrimChars() As Char = {Chr(91), Chr(123), Chr(125), Chr(93), Chr(32), Chr(61), Chr(9), Chr(34)}
 
 		If WoW_BankSite.Core.Parse.BankItemsRaw.Count = 0 Then
 			Exit Sub
@@ -101,7 +100,7 @@ Public Class Parse
 			    ' Trim cuts these characters only from the ends. A tab then ["Name|Server"] = {
 			    ' becomes Name|Server, and the regex match guarantees the bar split gives two
 			    ' parts.
-			    nextItem = nextItem.Trim(rgxCharacterSplitter)
+			    nextItem = nextItem.Trim(HeaderTrimChars)
 				splitData = nextItem.Split("|")
 				' The header puts the character before the server, so the server is passed first.
 				AddCharacter(splitData(1), splitData(0))
@@ -120,13 +119,12 @@ Public Class Parse
 	Public Shared Sub GetCharacterBankItems(ByVal Server As String, ByVal Character As String)
 		Dim aItem As String
 		Dim splitData() As String
-		Dim ItemDescription, ItemIcon, ItemName, ItemID As String
+		Dim ItemIcon, ItemName, ItemID As String
         Dim ItemCount As String
 		Dim Itemcomplete As Boolean = False
-        Dim ItemSplitter() As Char = {Chr(9)}
 		Dim ItemDescriptionSplitter() As Char = {Chr(91), Chr(93)}
-		Dim WhereIsID() As Char = {Chr(91), Chr(104)}
-		Dim rgxChar() As Char = {Chr(44), Chr(34)}
+		Dim ItemNamePrefix() As Char = {Chr(91), Chr(104)}
+		Dim IconTrimChars() As Char = {Chr(44), Chr(34)}
 		Dim rgxItemID As New System.Text.RegularExpressions.Regex("\[\d.*\] =")
 		Dim rgxName As New System.Text.RegularExpressions.Regex("\["".*""\] = ")
 		Dim rgxIcon As New System.Text.RegularExpressions.Regex("\[""icon""\]")
@@ -162,7 +160,7 @@ Public Class Parse
                             ' on \ leaves Name", at index 4. The quote and comma are then trimmed.
                             splitData = aItem.Split("\")
                             aItem = splitData(4)
-                            ItemIcon = aItem.Trim(rgxChar)
+                            ItemIcon = aItem.Trim(IconTrimChars)
                         End If
 
                         'Grab the itemName and itemId
@@ -177,7 +175,7 @@ Public Class Parse
                             ' For example, piece 3 "h[Sword]" loses its closing bracket, then its
                             ' leading h and [, leaving "Sword". Piece 2 "x:42:0" gives the ID
                             ' "42".
-                            ItemName = ItemName.TrimStart(WhereIsID)
+                            ItemName = ItemName.TrimStart(ItemNamePrefix)
                             aItem = splitData(2)
 
                             'Seperate our ID and name
@@ -220,15 +218,10 @@ Public Class Parse
 	''' and returns 0.
 	''' </summary>
 	Private Shared Function GetCharacterStartLine(ByVal Server As String,ByVal Character As String) As Integer
-		Dim line As String
-		Dim rgxCharacterSplitter() As Char = {Chr(9)}
-
         Dim rgxPattern As String() = {"\[\""", Character, "\|", Server, "\", """", "\]"}
         Dim rgxStart As New System.Text.RegularExpressions.Regex(String.Concat(rgxPattern))
 
 		For i As Integer = 0 To WoW_BankSite.Core.Parse.BankItemsRaw.Count - 1
-			line = CType(WoW_BankSite.Core.Parse.BankItemsRaw(i), String)
-			line = line.Trim(rgxCharacterSplitter)
 			If (rgxStart.IsMatch(WoW_BankSite.Core.Parse.BankItemsRaw(i))) Then
 				Return i
 			End If
@@ -259,13 +252,12 @@ Public Class Parse
 	''' </summary>
 	Private Shared Sub AddCharacter(ByVal Server As String, ByVal Character As String)
 		Dim newItem As System.Windows.Forms.ListViewItem
-		Dim newSubItem As System.Windows.Forms.ListViewItem.ListViewSubItem
         Dim newCharacter As WoW_BankSite.Core.Characters.Character
 
 		newItem = New System.Windows.Forms.ListViewItem(Server)
 		newCharacter = New WoW_BankSite.Core.Characters.Character
 
-		newSubItem = newItem.SubItems.Add(Character)
+		newItem.SubItems.Add(Character)
 		newItem.Checked = WoW_BankSite.Core.Characters.IsChecked(Server, Character)
 		newItem.Tag = newCharacter
 		WoW_BankSite.Common.Forms.Main.lvwCharacters.Items.Add(newItem)

@@ -111,8 +111,8 @@ Namespace Forms
             ' ForwardDiagonal, BackwardDiagonal and then wraps back to 0.
             Dim GradientDirection As Integer = Me.graPanel.GradientDirection + 1
 
-            If GradientDirection > 3 Then
-                GradientDirection = 0
+            If GradientDirection > Drawing2D.LinearGradientMode.BackwardDiagonal Then
+                GradientDirection = Drawing2D.LinearGradientMode.Horizontal
             End If
 
             Me.graPanel.GradientDirection = GradientDirection

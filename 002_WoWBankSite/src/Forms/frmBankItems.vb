@@ -42,12 +42,12 @@ Public Class frmBankItems
 
     Private Sub GUIState()
         ' With no items, the selectors, Save and the context submenus are all disabled.
-        Dim st As Boolean = Me.lvwBankItems.Items.Count > 0
-        Me.cboCategory.Enabled = st
-        Me.cboEKP.Enabled = st
-        Me.cmdSave.Enabled = st
-        Me.ctxItems_Selection.Enabled = st
-        Me.ctxItems_Information.Enabled = st
+        Dim HasItems As Boolean = Me.lvwBankItems.Items.Count > 0
+        Me.cboCategory.Enabled = HasItems
+        Me.cboEKP.Enabled = HasItems
+        Me.cmdSave.Enabled = HasItems
+        Me.ctxItems_Selection.Enabled = HasItems
+        Me.ctxItems_Information.Enabled = HasItems
     End Sub
 
     Private Sub LoadEKP()
@@ -58,8 +58,8 @@ Public Class frmBankItems
             If strInput.Length > 0 Then
                 Dim eItem As New WoW_BankSite.Collections.EKP
                 ' Each line holds tab-separated KEY=value pairs. Blank lines are skipped.
-                eItem.Value = CStr(VellaZa.String.Parse.GetValue(strInput, "VALUE", ControlChars.Tab, "="))
-                eItem.Description = CStr(VellaZa.String.Parse.GetValue(strInput, "DESCRIPTION", ControlChars.Tab, "="))
+                eItem.Value = VellaZa.String.Parse.GetValue(strInput, "VALUE", ControlChars.Tab, "=")
+                eItem.Description = VellaZa.String.Parse.GetValue(strInput, "DESCRIPTION", ControlChars.Tab, "=")
 
                 Me.cboEKP.Items.Add(eItem)
             End If
@@ -96,7 +96,6 @@ Public Class frmBankItems
     End Sub
 
     Private Sub ListItems()
-        Dim strUnknown As String
         Dim intUnknown As Integer = 0
 
         'Clear ListView

@@ -48,7 +48,7 @@ Public Class frmFTPSettings
     ''' </summary>
     Private Function ValidateSettings() As Boolean
         ' Check the values in the FTP settings area.
-        Dim ex As System.Windows.Forms.Control
+        Dim InvalidField As System.Windows.Forms.Control
         Dim msg As String = ""
 
         ' With uploading off nothing is checked, so blank fields can still be saved.
@@ -57,22 +57,22 @@ Public Class frmFTPSettings
         End If
 
         If txtAddress.Text.Length = 0 Then
-            ex = txtAddress
+            InvalidField = txtAddress
             msg = "Please enter the address for this FTP server."
         End If
 
         If txtPort.Text.Length = 0 Then
-            ex = txtPort
+            InvalidField = txtPort
             msg = "Please enter a port for this FTP server. Default is 21."
         End If
 
         If txtUsername.Text.Length = 0 Then
-            ex = txtUsername
+            InvalidField = txtUsername
             msg = "Please enter the username for this FTP server."
         End If
 
         If txtPassword.Text.Length = 0 Then
-            ex = txtPassword
+            InvalidField = txtPassword
             msg = "Please enter the password for this FTP server." & vbCrLf & vbCrLf & _
                   "For security reasons, this password is stored both in" & vbCrLf & _
                   "program memory and on disk in an encrypted form." & vbCrLf & _
@@ -82,7 +82,7 @@ Public Class frmFTPSettings
 
         If msg.Length > 0 Then
             MessageBox.Show(msg, "Invalid FTP Settings", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            ex.Focus()
+            InvalidField.Focus()
             Return False
         End If
 
@@ -108,7 +108,7 @@ Public Class frmFTPSettings
             ' validation does not catch a blank port first.
             Settings.FTP.Port = Convert.ToInt32(txtPort.Text)
         Catch ex As Exception
-            Settings.FTP.Port = "21"
+            Settings.FTP.Port = 21
             MessageBox.Show("Error: FTP Port number is either blank or a non-integer value." & vbCrLf & "Using the default of 21.", "frmFTP.Connect()", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
@@ -131,13 +131,13 @@ Public Class frmFTPSettings
 
 	Private Sub chkFTP_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkFTP.CheckedChanged
 		' Enable or disable the FTP Settings area.
-		Dim fl As Boolean = chkFTP.Checked
-		txtAddress.Enabled = fl
-		txtPort.Enabled = fl
-		txtUsername.Enabled = fl
-		txtPassword.Enabled = fl
-        txtDirectory.Enabled = fl
-        chkPassiveMode.Enabled = fl
+		Dim FieldsEnabled As Boolean = chkFTP.Checked
+		txtAddress.Enabled = FieldsEnabled
+		txtPort.Enabled = FieldsEnabled
+		txtUsername.Enabled = FieldsEnabled
+		txtPassword.Enabled = FieldsEnabled
+        txtDirectory.Enabled = FieldsEnabled
+        chkPassiveMode.Enabled = FieldsEnabled
 	End Sub
 
 #End Region

@@ -160,14 +160,14 @@ Public Class frmMain
                 Locations.File.WoW_SavedVariables = dlgOpen.FileName
                 ' Same section and key as the read in frmMain_Load, so this choice is restored on
                 ' the next start.
-                VellaZa.IO.File.INI.Write("Settings", "SavedVariables", CType(.FileName, String), Locations.File.Settings)
+                VellaZa.IO.File.INI.Write("Settings", "SavedVariables", .FileName, Locations.File.Settings)
                 txtInputFile.Text = Locations.File.WoW_SavedVariables
 
                 'If a file is selected, try to essentially re-create the user selection..
-                Dim tmp As String = Parse.LoadBankItemsRaw()
+                Dim LoadResult As String = Parse.LoadBankItemsRaw()
                 ' An empty result from LoadBankItemsRaw means the file loaded; anything else is a
                 ' failure.
-                If tmp.Length = 0 Then
+                If LoadResult.Length = 0 Then
                     Parse.GetCharacterNames()
                     Characters.DoSelection()
                     cmdCatalogueItems.Enabled = True
@@ -176,7 +176,7 @@ Public Class frmMain
                     GUI.Status("BankItems not installed?")
                     ' A result of "-" only sets the status; any other result is shown as the
                     ' reason text.
-                    If tmp <> "-" Then MessageBox.Show("Could not load the SavedVariables.lua file because " & tmp, "SavedVariables.lua error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    If LoadResult <> "-" Then MessageBox.Show("Could not load the SavedVariables.lua file because " & LoadResult, "SavedVariables.lua error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
             End If
         End With
